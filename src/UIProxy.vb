@@ -172,7 +172,7 @@ Public Class UIProxy
                 Return UIProxy.ExecuteScalar("NumberGenerate", "GetJobNo", New Object() {Model.UserInfo.userJobCode})
             Case NumberType.ExpenseNo
                 Return UIProxy.ExecuteScalar("NumberGenerate", "GetExpenseNo", New Object() {code, Model.UserInfo.userJobCode})
-            Case NumberType.TransNoCC
+            Case NumberType.TransNo
                 Return UIProxy.ExecuteScalar("NumberGenerate", "GetTransNo", New Object() {code.Split("'"c)(1), code.Split("'"c)(0)})
             Case NumberType.TransNoDD
                 Return UIProxy.ExecuteScalar("NumberGenerate", "GetTransNoDD", New Object() {code.Split("'"c)(1), code.Split("'"c)(0)})
