@@ -55,7 +55,7 @@ Public Class UIProxy
             value = Compression.DeCompressDataSet(bytes).Tables(0).Rows(0)(0).ToString
 
 
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
             value = ""
         End Try
         Return value
@@ -89,10 +89,10 @@ Public Class UIProxy
         Try
             Dim bytes As Byte() = m_service.DownloadFile(fileName)
             Dim inStream As New System.IO.MemoryStream(bytes)
-            Dim outStream As New System.IO.FileStream(desPath, System.IO.FileMode.Create)
-            inStream.WriteTo(outStream)
-            inStream.Dispose()
-            outStream.Dispose()
+            Using outStream As New System.IO.FileStream(desPath, System.IO.FileMode.Create)
+                inStream.WriteTo(outStream)
+                inStream.Dispose()
+            End Using
             Return True
         Catch ex As Exception
             Return False
