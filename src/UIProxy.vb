@@ -67,8 +67,7 @@ Public Class UIProxy
 
     Public Shared Function GetFile(ByVal fileName As String) As Byte()
         Try
-            Dim bytes As Byte() = m_service.DownloadFile(fileName)
-            Return bytes
+            Return m_service.DownloadFile(fileName)
         Catch ex As Exception
             Return Nothing
         End Try
@@ -103,8 +102,7 @@ Public Class UIProxy
         Dim uploadStream As FileStream = Nothing
         Try
             uploadStream = File.OpenRead(fromPath)
-            Dim filebytes As Byte() = Nothing
-            filebytes = StringUtil.ConvertStreamToByteBuffer(uploadStream)
+            Dim filebytes As Byte() = StringUtil.ConvertStreamToByteBuffer(uploadStream)
             m_service.UploadFile(destinationPath, filebytes)
             Return True
         Catch ex As Exception
