@@ -2,10 +2,10 @@ Imports System.Threading.Tasks
 Imports BRIRENEX.Util
 
 ''' <summary>
-''' The jobs that call the server, run through UIProxy and Proxy.Service against the stand-in.
+''' What calls the server, run through UIProxy and Proxy.Service against the stand-in.
 ''' </summary>
 <Collection("Server")>
-Public Class ServerJobTests
+Public Class ServerTests
 
     Private Const Dll As String = "BRIRENEX.Common.DataAccess"
 
